@@ -15,7 +15,7 @@ Namespace DB
 ''' clsDBInteractionBase.
 ''' </summary>
 Public Class clsPerson
-    Inherits ThemaPerson.DB.clsDBInteractionBase
+    Inherits Global.ThemaPerson.DB.clsDBInteractionBase
 
 #Region "Member Variables"
     ''' <summary>
