@@ -7,13 +7,7 @@ PORT=14331
 for projekt in stubs/SqlServer Beispiel tests/ThemaPerson.Tests; do
     dotnet build "$projekt" -nologo -v q
 done
-dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll $PORT src/DB/ThemenManagement.sql tests/ThemaPerson.Tests/Fehlercode.sql > sqlserver.log 2>&1 &
-SERVER=$!
-trap 'kill $SERVER 2>/dev/null' EXIT
-until grep -q listening sqlserver.log; do
-    kill -0 $SERVER || { cat sqlserver.log; exit 1; }
-    sleep 0.5
-done
+. stubs/SqlServer/starten.sh $PORT src/DB/ThemenManagement.sql tests/ThemaPerson.Tests/Fehlercode.sql
 RUNNER=$(ls ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
 ANZEIGE=""
 [ -z "$DISPLAY" ] && ANZEIGE="xvfb-run -a"
