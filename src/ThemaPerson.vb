@@ -178,6 +178,7 @@ Public Overloads Property Show_Editfunctions() As Boolean
             ToolStripButton1.Visible = True
             ToolStripButton2.Visible = True
             ToolStripButton4.Visible = True
+            ContextMenuStrip1.Enabled = Show_Toolbar
 
             NeuePersonToolStripMenuItem.Visible = True
             PersonBearbeitenToolStripMenuItem.Visible = True
@@ -227,16 +228,20 @@ Public Overloads Property Show_Editfunctions() As Boolean
         Dim Person As New frmThemaPerson
 
         Dim thpe As Global.ThemaPerson.db.ThemaPerson
-        Person.ShowDialog()
+        Try
+            Person.ShowDialog()
 
-        ' The assignment is stored only on OK. The selected values must convert to Integer.
-        If Person.DialogResult = DialogResult.OK Then
-            thpe = New Global.ThemaPerson.db.ThemaPerson
-            thpe.Add_New(ThemaNr, CInt(Person.cbboxperson.SelectedValue), CInt(Person.cbboxfunktion.SelectedValue), Person.txtBemerkung.Text)
-            Refresh()
-        End If
-        ' A dialog shown with ShowDialog is not disposed on close, so it is released here.
-        Person.Dispose()
+            ' The assignment is stored only on OK. The selected values must convert to Integer.
+            If Person.DialogResult = DialogResult.OK Then
+                thpe = New Global.ThemaPerson.db.ThemaPerson
+                thpe.Add_New(ThemaNr, CInt(Person.cbboxperson.SelectedValue), CInt(Person.cbboxfunktion.SelectedValue), Person.txtBemerkung.Text)
+                Refresh()
+            End If
+        Finally
+            ' A dialog shown with ShowDialog is not disposed on close, so it is released here.
+            Person.Dispose()
+            If thpe IsNot Nothing Then thpe.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -246,11 +251,14 @@ Public Overloads Property Show_Editfunctions() As Boolean
     Private Shadows Sub Refresh()
         Dim kUser As New Global.ThemaPerson.db.ThemaPerson
         Dim x As New DataTable
-        x = CType(kUser.Get_Personen(ThemaNr), DataTable)
-        C1Personen.DataSource = x
-        C1Personen.DataMember = x.TableName
-        SpaltenTitel.Spaltentitel_aktualisieren(C1Personen, "ThemaPersonen", x, True)
-        kUser.Dispose()
+        Try
+            x = CType(kUser.Get_Personen(ThemaNr), DataTable)
+            C1Personen.DataSource = x
+            C1Personen.DataMember = x.TableName
+            SpaltenTitel.Spaltentitel_aktualisieren(C1Personen, "ThemaPersonen", x, True)
+        Finally
+            kUser.Dispose()
+        End Try
     End Sub
 
 
@@ -269,6 +277,7 @@ Public Overloads Property Show_Editfunctions() As Boolean
 
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         Dim thpe As Global.ThemaPerson.db.ThemaPerson
+        Dim Person As frmThemaPerson
         Try
 
 
@@ -276,7 +285,7 @@ Public Overloads Property Show_Editfunctions() As Boolean
             ' The ThemaPersonNr column of the current row identifies the assignment to load.
             thpe.Get_ThemaPerson(CType(C1Personen.Columns("ThemaPersonNr").Value, Integer))
 
-            Dim Person As New frmThemaPerson
+            Person = New frmThemaPerson
             Person.cbboxfunktion.SelectedValue = thpe.iFunktionNr.Value
             Person.cbboxperson.SelectedValue = thpe.iPersonNr.Value
             Person.txtBemerkung.Text = thpe.sBemerkung.Value
@@ -312,16 +321,23 @@ Public Overloads Property Show_Editfunctions() As Boolean
         Catch ex As Exception
             ' Any load or save error only shows its message. The grid is not reloaded.
             MsgBox(ex.Message)
+        Finally
+            If Person IsNot Nothing Then Person.Dispose()
+            If thpe IsNot Nothing Then thpe.Dispose()
         End Try
     End Sub
 
 
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
-        ' Deletes the assignment in the current row, and reloads only after Yes.
+        ' Deletes the assignment in the current row, and reloads only after Yes. Without a current
+        ' row there is nothing to delete.
+        Dim nr As Object = C1Personen.Columns("ThemaPersonNr").Value
+        If nr Is Nothing OrElse IsDBNull(nr) Then Exit Sub
         If MsgBox("Beziehung zur Person löschen", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
 
             Dim thpe As New Global.ThemaPerson.db.ThemaPerson
-            thpe.Delete_Thema(CType(C1Personen.Columns("ThemaPersonNr").Value, Integer))
+            thpe.Delete_Thema(CType(nr, Integer))
+            thpe.Dispose()
 
             Refresh()
 

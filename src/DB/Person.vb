@@ -33,8 +33,11 @@ Public Class Person
         cpMainConnectionProvider = conn
         iPersonNr = Nr
         conn.OpenConnection()
-        daten = Me.SelectOne
-        conn.CloseConnection(True)
+        Try
+            daten = Me.SelectOne
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Try
         Catch ex As Exception
         End Try
@@ -49,8 +52,11 @@ Public Class Person
         iMutierer = Mitarbeiternr
         daMutiert_am = Now
         conn.OpenConnection()
-        Me.Update()
-        conn.CloseConnection(True)
+        Try
+            Me.Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
 
     End Function
@@ -74,8 +80,11 @@ Public Class Person
         daMutiert_am = Now
         iMutierer = Mitarbeiternr
         conn.OpenConnection()
-        Me.Insert()
-        conn.CloseConnection(True)
+        Try
+            Me.Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = True
     End Function
     ''' <summary>
@@ -90,8 +99,11 @@ Public Class Person
         daMutiert_am = Now
         iMutierer = Mitarbeiternr
         conn.OpenConnection()
-        Me.Update()
-        conn.CloseConnection(True)
+        Try
+            Me.Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
     End Function
     ''' <summary>
@@ -103,8 +115,11 @@ Public Class Person
         End If
         cpMainConnectionProvider = conn
         conn.OpenConnection()
-        MyBase.Delete()
-        conn.CloseConnection(True)
+        Try
+            MyBase.Delete()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
     End Function
     ''' <summary>
@@ -134,8 +149,11 @@ Public Class Person
         iMutierer = Mitarbeiternr
         cpMainConnectionProvider = conn
         conn.OpenConnection()
-        Me.Insert()
-        conn.CloseConnection(True)
+        Try
+            Me.Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = True
     End Function
     ''' <summary>

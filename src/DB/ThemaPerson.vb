@@ -17,8 +17,11 @@ Public Class ThemaPerson
         cpMainConnectionProvider = conn
         iThemaPersonNr = Nr
         conn.OpenConnection()
-        daten = Me.SelectOne
-        conn.CloseConnection(True)
+        Try
+            daten = Me.SelectOne
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Try
         Catch ex As Exception
         End Try
@@ -29,8 +32,11 @@ Public Class ThemaPerson
         iMutierer = Mitarbeiternr
         daMutiert_am = Now
         conn.OpenConnection()
-        Me.Update()
-        conn.CloseConnection(True)
+        Try
+            Me.Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
 
     End Function
@@ -52,8 +58,11 @@ Public Class ThemaPerson
         daMutiert_am = Now
         iMutierer = Mitarbeiternr
         conn.OpenConnection()
-        Me.Insert()
-        conn.CloseConnection(True)
+        Try
+            Me.Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = True
     End Function
     ''' <summary>
@@ -68,8 +77,11 @@ Public Class ThemaPerson
         daMutiert_am = Now
         iMutierer = Mitarbeiternr
         conn.OpenConnection()
-        Me.Update()
-        conn.CloseConnection(True)
+        Try
+            Me.Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
     End Function
     Public Overloads Function Delete(Optional ByVal Basenr As Integer = 0) As Integer
@@ -78,8 +90,11 @@ Public Class ThemaPerson
         End If
         cpMainConnectionProvider = conn
         conn.OpenConnection()
-        MyBase.Delete()
-        conn.CloseConnection(True)
+        Try
+            MyBase.Delete()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
     End Function
     ''' <summary>
@@ -102,8 +117,11 @@ Public Class ThemaPerson
         iMutierer = Mitarbeiternr
         cpMainConnectionProvider = conn
         conn.OpenConnection()
-        Me.Insert()
-        conn.CloseConnection(True)
+        Try
+            Me.Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = True
     End Function
 

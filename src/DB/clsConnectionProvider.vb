@@ -37,8 +37,7 @@ Public Class clsConnectionProvider
     End Property
 
     ''' <summary>
-    ''' A call that failed before its CloseConnection leaves the connection open; it is then used as
-    ''' it is.
+    ''' A connection that is open already is used as it is.
     ''' </summary>
     Public Function OpenConnection() As Boolean
         If m_scoDBConnection.State <> ConnectionState.Open Then

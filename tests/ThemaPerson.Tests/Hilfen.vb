@@ -35,9 +35,9 @@ Friend Module Hilfen
     End Function
 
     ''' <summary>
-    ''' Answers the next modal window (the dialog or a message box) from a timer.
+    ''' Answers the next modal window (the dialog or a message box) from the timer it returns.
     ''' </summary>
-    Public Sub Antworten(ByVal antwort As Action(Of Form))
+    Public Function Antworten(ByVal antwort As Action(Of Form)) As Timer
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                Dim modal As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
@@ -46,7 +46,8 @@ Friend Module Hilfen
                                antwort(modal)
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     ''' <summary>
     ''' A new active person and role, and a link of them to topic themaNr; returns the link's key.

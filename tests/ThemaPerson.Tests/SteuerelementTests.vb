@@ -143,6 +143,21 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
+    Public Sub J4_Loeschen_ohne_Zeile_fragt_nicht()
+        Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(403)
+        Dim gefragt As Boolean
+        Dim antwort As Timer = Antworten(Sub(frage)
+                                             gefragt = True
+                                             frage.DialogResult = DialogResult.Yes
+                                         End Sub)
+
+        personen.ToolStripButton2.PerformClick()
+        antwort.Stop()
+
+        Assert.That(gefragt, [Is].False)
+    End Sub
+
+    <Test>
     Public Sub J5_Ohne_Toolbar_nur_lesen()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(501, "Lesen", p, f)
