@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 
 ''' <summary>
-''' The data classes' jobs J7 to J9 and the rules they rest on.
+''' The data classes' jobs and the rules they rest on.
 ''' </summary>
 <TestFixture>
 Public Class DatenTests
@@ -17,7 +17,7 @@ Public Class DatenTests
     End Function
 
     <Test>
-    Public Sub J7_Person_anlegen_kopieren_und_loeschen()
+    Public Sub Person_anlegen_kopieren_und_loeschen()
         Dim p As New DB.Person
         Dim nr As Integer = p.Add_New()
         p.sName = "Keller"
@@ -47,7 +47,7 @@ Public Class DatenTests
     End Sub
 
     <Test>
-    Public Sub J8_ThemaPerson_anlegen_kopieren_und_loeschen()
+    Public Sub ThemaPerson_anlegen_kopieren_und_loeschen()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(801, "Link", p, f)
         Assert.That(New DB.ThemaPerson().Get_Personen(801).Rows(0)("ThemaPersonNr"), [Is].EqualTo(nr))
@@ -73,7 +73,7 @@ Public Class DatenTests
     End Sub
 
     <Test>
-    Public Sub J9_Funktion_auf_eigener_und_geteilter_Verbindung()
+    Public Sub Funktion_auf_eigener_und_geteilter_Verbindung()
         Dim f As New DB.clsFunktion
         f.iFunktionNr = 901
         f.sBezeichnung = "Berater"

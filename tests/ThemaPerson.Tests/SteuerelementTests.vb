@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The control's jobs J1 to J6, on a form as the example host puts it.
+''' The control's jobs, on a form as the example host puts it.
 ''' </summary>
 <TestFixture>
 Public Class SteuerelementTests
@@ -23,7 +23,7 @@ Public Class SteuerelementTests
     End Function
 
     <Test>
-    Public Sub J1_Thema_zeigt_seine_aktiven_Personen_mit_Spaltentiteln()
+    Public Sub Thema_zeigt_seine_aktiven_Personen_mit_Spaltentiteln()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(101, "Anders", p, f)
         Dim weg As Integer = Verknuepfung(101, "Weg", p, f)
@@ -41,7 +41,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J2_Neue_Person_speichert_die_Auswahl_des_Dialogs()
+    Public Sub Neue_Person_speichert_die_Auswahl_des_Dialogs()
         Dim p, f As Integer
         Verknuepfung(201, "Erster", p, f)
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(201)
@@ -65,7 +65,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J2_Abbruch_speichert_nichts()
+    Public Sub Abbruch_speichert_nichts()
         Dim vorher As Integer = New DB.clsThemaPerson().SelectAll().Rows.Count
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(202)
         Antworten(Sub(dialog) CType(dialog, frmThemaPerson).btnAbbruch.PerformClick())
@@ -76,7 +76,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J3_Bearbeiten_speichert_und_behaelt_die_Zeile()
+    Public Sub Bearbeiten_speichert_und_behaelt_die_Zeile()
         Dim p, f, p2, f2 As Integer
         Verknuepfung(301, "Alpha", p, f)
         Dim nr As Integer = Verknuepfung(301, "Beta", p2, f2)
@@ -102,7 +102,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J3_Doppelklick_ohne_Zeile_zeigt_den_Fehler()
+    Public Sub Doppelklick_ohne_Zeile_zeigt_den_Fehler()
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(302)
         Dim meldung As Form = Nothing
         Antworten(Sub(fenster)
@@ -117,7 +117,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J4_Loeschen_mit_Ja_setzt_den_Link_inaktiv()
+    Public Sub Loeschen_mit_Ja_setzt_den_Link_inaktiv()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(401, "Gelöscht", p, f)
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(401)
@@ -130,7 +130,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J4_Loeschen_mit_Nein_behaelt_die_Zeile()
+    Public Sub Loeschen_mit_Nein_behaelt_die_Zeile()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(402, "Bleibt", p, f)
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(402)
@@ -143,7 +143,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J4_Loeschen_ohne_Zeile_fragt_nicht()
+    Public Sub Loeschen_ohne_Zeile_fragt_nicht()
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(403)
         Dim gefragt As Boolean
         Dim antwort As Timer = Antworten(Sub(frage)
@@ -158,7 +158,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J5_Ohne_Toolbar_nur_lesen()
+    Public Sub Ohne_Toolbar_nur_lesen()
         Dim p, f As Integer
         Dim nr As Integer = Verknuepfung(501, "Lesen", p, f)
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(501, toolbar:=False)
@@ -179,7 +179,7 @@ Public Class SteuerelementTests
     End Sub
 
     <Test>
-    Public Sub J6_Ohne_Editfunktionen_sind_die_Befehle_verborgen()
+    Public Sub Ohne_Editfunktionen_sind_die_Befehle_verborgen()
         Dim personen As Global.ThemaPerson.ThemaPerson = Steuerelement(601, editfunktionen:=False)
 
         Dim befehle As ToolStripItem() = {personen.ToolStripButton1, personen.ToolStripButton2, personen.ToolStripButton4,
