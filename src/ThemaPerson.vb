@@ -7,7 +7,6 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class ThemaPerson
     Private SpaltenTitel As New Global.ThemaPerson.Utils.Tabellenspalte
-    Dim dokumente As New DataTable
     Private m_ConnectionString As String
     Private m_Themanr As Integer
     Private m_Doktype As Integer
@@ -249,15 +248,15 @@ Public Overloads Property Show_Editfunctions() As Boolean
     ''' rather than repainting. Each call binds a new DataTable, which resets the current row.
     ''' </summary>
     Private Shadows Sub Refresh()
-        Dim kUser As New Global.ThemaPerson.db.ThemaPerson
-        Dim x As New DataTable
+        Dim thpe As New Global.ThemaPerson.db.ThemaPerson
+        Dim personen As DataTable
         Try
-            x = CType(kUser.Get_Personen(ThemaNr), DataTable)
-            C1Personen.DataSource = x
-            C1Personen.DataMember = x.TableName
-            SpaltenTitel.Spaltentitel_aktualisieren(C1Personen, "ThemaPersonen", x, True)
+            personen = CType(thpe.Get_Personen(ThemaNr), DataTable)
+            C1Personen.DataSource = personen
+            C1Personen.DataMember = personen.TableName
+            SpaltenTitel.Spaltentitel_aktualisieren(C1Personen, "ThemaPersonen", personen, True)
         Finally
-            kUser.Dispose()
+            thpe.Dispose()
         End Try
     End Sub
 
@@ -269,7 +268,7 @@ Public Overloads Property Show_Editfunctions() As Boolean
 
     End Sub
 
-    Private Sub C1Dokumente_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1Personen.MouseDown
+    Private Sub C1Personen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1Personen.MouseDown
         ' Moves the current row to the one under the pointer, so the context menu and double-click
         ' act on the clicked row.
         C1Personen.Bookmark = C1Personen.RowContaining(e.Y)
@@ -333,7 +332,7 @@ Public Overloads Property Show_Editfunctions() As Boolean
         ' row there is nothing to delete.
         Dim nr As Object = C1Personen.Columns("ThemaPersonNr").Value
         If nr Is Nothing OrElse IsDBNull(nr) Then Exit Sub
-        If MsgBox("Beziehung zur Person löschen", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If MsgBox("Beziehung zur Person löschen", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
             Dim thpe As New Global.ThemaPerson.db.ThemaPerson
             thpe.Delete_Thema(CType(nr, Integer))

@@ -12,7 +12,7 @@ Public Class frmThemaPerson
         InitializeComponent()
         ' Lists load in the constructor, before the form shows; the procedures must return the
         ' columns named below.
-        Dim tb As New DataTable
+        Dim tb As DataTable
         tb = p.Get_Aktive_Personen
         cbboxperson.DataSource = tb
         cbboxperson.ValueMember = "ID"
