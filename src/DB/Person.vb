@@ -24,9 +24,6 @@ Public Class Person
 
     Public Overloads Sub Dispose()
         MyBase.Dispose()
-        Try
-        Catch
-        End Try
     End Sub
 
     Public Function Get_Person(ByVal Nr As Integer)
@@ -37,9 +34,6 @@ Public Class Person
             daten = Me.SelectOne
         Finally
             conn.CloseConnection(True)
-        End Try
-        Try
-        Catch ex As Exception
         End Try
     End Function
 

@@ -22,9 +22,6 @@ Public Class ThemaPerson
         Finally
             conn.CloseConnection(True)
         End Try
-        Try
-        Catch ex As Exception
-        End Try
     End Function
 
     Public Function Save_Data() As Integer
